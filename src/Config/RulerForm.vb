@@ -472,6 +472,7 @@ Public Class RulerForm
 
                 End If
 
+                AppSettings.DefaultWidth = AppSettings.SecondaryWidth
                 ' Option changes are written to Option.ini only on this path.
                 EditOptionCollectY(OptionFilePath, 0)
 
