@@ -939,7 +939,7 @@ Public Class RulerForm
                 If HOIHOI < 0 Then
                     ' Shrinking stops at 510 px, and growing stops one pixel short of the
                     ' working-area height.
-                    If Me.Height > 510 + HOIHOI Then
+                    If Me.Height > 510 - HOIHOI Then
 
                         Me.Height = Me.Height + HOIHOI
                     End If
@@ -1339,7 +1339,7 @@ Public Class RulerForm
 
                     End If
 
-                    If Me.ChkSize.Checked AndAlso Me.Height > 510 - MoveStep Then
+                    If Me.ChkSize.Checked AndAlso Me.Height > 510 + MoveStep Then
 
                         Me.Height = Me.Height - MoveStep
                         Me.BringToFront()
@@ -1879,7 +1879,7 @@ Public Class RulerForm
         End If
 
         ' Shrinking stops at 510 px, as with mouse and key resizing.
-        If ChkSize.Checked AndAlso Me.Height > 510 - MoveStep Then
+        If ChkSize.Checked AndAlso Me.Height > 510 + MoveStep Then
 
             Me.Height = Me.Height - MoveStep
 
