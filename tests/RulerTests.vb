@@ -266,11 +266,11 @@ Public Class RulerTests
     End Sub
 
     ''' <summary>
-    ''' Writes Scale_Spec.ini with the section Scale_NO:1: 縮尺 100 and 4000 at 300 px, less the
+    ''' Writes Scale_Spec.ini with the section Scale_NO:1: 縮尺 50 and 2000 at 400 px, less the
     ''' keys named.
     ''' </summary>
     Private Sub WriteSavedScale(ByVal ParamArray without() As String)
-        Dim lines() As String = {"[Scale_NO:1]", "NO=1", "Scale_XY_Kubun=Y", "Scale_Memori_N=0", "Scale_Memori_S=0", "Scale_Memori_W=1", "Scale_Memori_E=1", "Form_Caption_String=PCS 分一x", "Form_Back_Color=LightCyan", "Form_Opacity_100=65", "LengthCombo_InitItem= 4000", "LengthCombo_Value= 4000", "Scale_Factor=100", "Memori_Pitch=0.75", "Point_Length=300", "Memori_Count=40"}
+        Dim lines() As String = {"[Scale_NO:1]", "NO=1", "Scale_XY_Kubun=Y", "Scale_Memori_N=0", "Scale_Memori_S=0", "Scale_Memori_W=1", "Scale_Memori_E=1", "Form_Caption_String=PCS 分一x", "Form_Back_Color=LightCyan", "Form_Opacity_100=65", "LengthCombo_InitItem= 2000", "LengthCombo_Value= 2000", "Scale_Factor=50", "Memori_Pitch=2", "Point_Length=400", "Memori_Count=20"}
         File.WriteAllLines(IniPath("Scale_Spec.ini"), lines.Where(Function(l) Not without.Contains(l.Split("="c)(0))))
     End Sub
 
@@ -280,9 +280,11 @@ Public Class RulerTests
         Form = Start("12345678901,1")
 
         Assert.Equal("基準寸法合せ", Form.BtnMemoriAwase.Text)
-        Assert.Equal("100", Form.CmbBairitu.Text)
-        Assert.Equal(CInt(750 - 7.5), Ticks(Form)(0).Y1)
-        Assert.Equal(675, Ticks(Form)(9).Y1)
+        Assert.Equal(" 50", Form.CmbBairitu.Text)
+        Assert.Equal(730, Ticks(Form)(0).Y1)
+        Assert.Equal(550, Ticks(Form)(9).Y1)
+        Click(Form, 80, 460)
+        Assert.Equal("長さ　1,450", Form.LblLengthDisplay.Text)
     End Sub
 
     <Fact>

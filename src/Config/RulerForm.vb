@@ -314,7 +314,7 @@ Public Class RulerForm
 
         If CommandArgCount >= 2 Then
             BairituText = CStr(AppSettings.LeftMargin)
-            Me.CmbBairitu.SelectedItem = CStr(AppSettings.LeftMargin)
+            If Me.CmbBairitu.Items.Contains(CStr(AppSettings.LeftMargin)) Then Me.CmbBairitu.SelectedItem = CStr(AppSettings.LeftMargin)
         End If
         ' Base-length items are five characters with leading spaces. For example, 4000 must become
         ' " 4000" to be found.
