@@ -24,7 +24,7 @@ Public Class ProcessTests
     End Function
 
     <Fact>
-    Public Sub J1_J10_ASecondStartIsRefusedAndEndOrEscEndsTheProgram()
+    Public Sub J1_J10_ASecondStartIsRefusedAndEndOrEscEndsTheCalibratedProgram()
         Dim first As Process = Launch()
         Dim second As Process = Nothing
         Try
@@ -41,7 +41,10 @@ Public Class ProcessTests
             Assert.True(first.WaitForExit(30000))
 
             first = Launch()
-            Xdotool("key --window " & WindowNamed("^PCS") & " Escape")
+            ruler = WindowNamed("^PCS")
+            Xdotool("mousemove --window " & ruler & " 70 263 click 1 sleep 0.5 type 100")
+            Xdotool("key Return sleep 0.5 type 4000")
+            Xdotool("key Return sleep 0.5 mousemove --window " & ruler & " 20 450 click 1 sleep 2 key Escape")
             Assert.True(first.WaitForExit(30000))
         Finally
             For Each started As Process In {first, second}

@@ -11,6 +11,8 @@ Public Class Design1
         Me.ShowInTaskbar = False
         Me.StartPosition = System.Windows.Forms.FormStartPosition.CenterScreen
         Me.Text = "目盛作成中"
+        ' Never takes the focus, which would leave the ruler with none after Dispose.
+        Me.Enabled = False
     End Sub
 End Class
 End Namespace
