@@ -162,6 +162,11 @@ Public Class RulerTests
         Raise(Form.LblMessage, "OnMouseDown", New MouseEventArgs(MouseButtons.Left, 1, 5, 5, 0))
         Raise(Form.LblMessage, "OnMouseMove", New MouseEventArgs(MouseButtons.Left, 0, 12, 5, 0))
         Assert.Equal(x + 7, Form.Left)
+        Raise(Form.LblMessage, "OnMouseUp", New MouseEventArgs(MouseButtons.Left, 1, 12, 5, 0))
+
+        Raise(Form.LabelMove, "OnMouseDown", New MouseEventArgs(MouseButtons.Left, 1, 5, 5, 0))
+        Raise(Form.LabelMove, "OnMouseMove", New MouseEventArgs(MouseButtons.Left, 0, 12, 5, 0))
+        Assert.Equal(x + 14, Form.Left)
     End Sub
 
     <Fact>

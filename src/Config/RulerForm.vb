@@ -1972,7 +1972,7 @@ Public Class RulerForm
 
     ''' <summary>
     ''' Lets the form be dragged by its labels. LabelMove is also handled by LabelMove_MouseDown, so
-    ''' both run.
+    ''' both run; its moves go to LabelMove_MouseMove alone, so that each step moves the form once.
     ''' </summary>
     Private Sub Label_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles Label2.MouseDown, LblLengthDisplay.MouseDown, LblMessage.MouseDown, LabelMove.MouseDown, Label3.MouseDown, Label5.MouseDown
         If ChkSize.Checked Then
@@ -1985,7 +1985,7 @@ Public Class RulerForm
 
     End Sub
 
-    Private Sub Label_MouseMove(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles Label2.MouseMove, LblLengthDisplay.MouseMove, LblMessage.MouseMove, LabelMove.MouseMove, Label3.MouseMove, Label5.MouseMove
+    Private Sub Label_MouseMove(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles Label2.MouseMove, LblLengthDisplay.MouseMove, LblMessage.MouseMove, Label3.MouseMove, Label5.MouseMove
         If ChkSize.Checked Then
             Exit Sub
         End If
