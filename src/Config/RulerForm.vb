@@ -435,6 +435,7 @@ Public Class RulerForm
                         If AppSettings.ShowFooter Then AppSettings.BorderStyle += 4
                         If AppSettings.ShowBorder Then AppSettings.BorderStyle += 8
 
+                        Me.Label0.Visible = True : Me.Label20.Visible = True
                         Select Case AppSettings.BorderStyle
 
                             Case 4
