@@ -1966,7 +1966,7 @@ Public Class RulerForm
             Btn_Left.Enabled = False
             Btn_Right.Enabled = False
         Else
-            BtnFormWidth.Visible = False
+            BtnZenHaba.Visible = False
             BtnHanHaba.Visible = False
         End If
     End Sub
