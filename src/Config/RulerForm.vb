@@ -1316,7 +1316,7 @@ Public Class RulerForm
                     ' In size mode Up lengthens the ruler and Down shortens it, with the same 510
                     ' px floor as mouse resizing.
                     If Me.ChkSize.Checked Then
-                        If Me.Height < Screen.PrimaryScreen.WorkingArea.Height + MoveStep Then
+                        If Me.Height < Screen.PrimaryScreen.WorkingArea.Height - MoveStep Then
 
                             Me.Height = Me.Height + MoveStep
                             Me.BringToFront()
