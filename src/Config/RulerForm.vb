@@ -1205,7 +1205,7 @@ Public Class RulerForm
         If ChkSize.Checked Then Exit Sub
         If e.KeyCode = Keys.Enter Then
             If InStr(Me.CmbKijunLength.Text, "㎜") = 0 Then
-                If Len(Trim(Me.CmbKijunLength.Text)) <= 3 Then
+                If Len(Trim(Me.CmbKijunLength.Text)) <= 4 Then
                     Me.CmbKijunLength.Text = " " & Trim(Me.CmbKijunLength.Text)
                 Else
                     Me.CmbKijunLength.Text = Trim(Me.CmbKijunLength.Text)
