@@ -2,6 +2,7 @@ Namespace Config
 Public Class RulerForm
 
     Private ListA2() As Microsoft.VisualBasic.PowerPacks.LineShape      '右側の目盛ライン
+    Private MemoriContainer As Microsoft.VisualBasic.PowerPacks.ShapeContainer  '目盛ラインのShapeContainer
     Private ListB2() As Label                                           '右側の目盛数字
     Private ListC1() As Microsoft.VisualBasic.PowerPacks.LineShape      '左側の目盛ライン
     Private ListD1() As Label                                           '左側の目盛数字
@@ -580,6 +581,7 @@ Public Class RulerForm
         'コントロールのParent属性を変更することで
         'フォーム上に配置する
         shapeContainerA.Parent = Me
+        MemoriContainer = shapeContainerA
 
         ProbeY = Y1
         ' PointLength is recomputed from the passed Y. A caller passing Height - (PointLength +
@@ -837,8 +839,8 @@ Public Class RulerForm
     End Sub
 
     ''' <summary>
-    ''' Disposes the tick lines and number labels made by the last ProbeXY and clears
-    ''' bln_MemoriDrawn. Label slot 0 is skipped because it is never created.
+    ''' Disposes the tick lines and number labels made by the last ProbeXY, and their container, and
+    ''' clears bln_MemoriDrawn. Label slot 0 is skipped because it is never created.
     ''' </summary>
     Private Sub Scale1_05()
 
@@ -873,6 +875,7 @@ Public Class RulerForm
                 Next
 
             End If
+            MemoriContainer.Dispose()
 
         End If
 
