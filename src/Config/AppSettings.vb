@@ -156,15 +156,14 @@ Module AppSettings
     End Function
 
     ''' <summary>
-    ''' Writes one key in the given section and file through the API. The API's own success value is
-    ''' discarded. The result comes from Err.Number, not from the call.
+    ''' Writes one key in the given section and file through the API. A failed call gives -1;
+    ''' otherwise the result comes from Err.Number.
     ''' </summary>
     Public Function WriteIniValue(ByVal strApplicationName As String, ByVal strKeyName As String, ByVal strData As String, ByVal strIniFile As String) As Integer
 
         Dim nRet As Integer = -1
 
-        WritePrivateProfileString(strApplicationName, strKeyName, strData, strIniFile)
-        nRet = Err.Number
+        If WritePrivateProfileString(strApplicationName, strKeyName, strData, strIniFile) <> 0 Then nRet = Err.Number
 
         Return nRet
 
