@@ -23,7 +23,7 @@ Friend Module ImageResources
     Friend ReadOnly Property ResourceManagerInstance() As Global.System.Resources.ResourceManager
         Get
             If Object.ReferenceEquals(resourceMan, Nothing) Then
-                Dim temp As Global.System.Resources.ResourceManager = New Global.System.Resources.ResourceManager("Scale.Resources", GetType(ImageResources).Assembly)
+                Dim temp As Global.System.Resources.ResourceManager = New Global.System.Resources.ResourceManager("App.ImageResources", GetType(ImageResources).Assembly)
                 resourceMan = temp
             End If
             Return resourceMan
