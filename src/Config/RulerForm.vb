@@ -381,7 +381,7 @@ Public Class RulerForm
         If e.Button = System.Windows.Forms.MouseButtons.Right Then
             '右クリックの時、オプション画面を表示
             TopMost() = False
-            If My.MainContext.OptionForm.ShowDialog(Me) = System.Windows.Forms.DialogResult.OK Then
+            If My.Forms.OptionForm.ShowDialog(Me) = System.Windows.Forms.DialogResult.OK Then
 
                 ' The Secondary* values hold the dialog's choices. They become the current
                 ' settings only after OK.
@@ -570,7 +570,7 @@ Public Class RulerForm
         Dim lineCount As Integer
 
         LastProbeY = Y1
-        My.MainContext.Design1.Show()
+        My.Forms.Design1.Show()
 
         'ShapeContainer生成
         Dim shapeContainerA As New Microsoft.VisualBasic.PowerPacks.ShapeContainer()
@@ -829,7 +829,7 @@ Public Class RulerForm
         Me.CmbBairitu.SelectionStart = Len(Me.CmbBairitu.Text)
         Me.CmbBairitu.SelectionLength = 0
 
-        My.MainContext.Design1.Dispose()
+        My.Forms.Design1.Dispose()
         Me.ChkIchi.Select()
         Me.BringToFront()
         Me.TopMost() = True
