@@ -561,7 +561,7 @@ Public Class RulerForm
     ''' <summary>
     ''' Rebuilds both tick columns and their number labels from the current calibration. It erases
     ''' the previous ticks first, saves the result to the spec file, and leaves the form in reading
-    ''' mode. Design1 is shown for the duration and disposed at the end.
+    ''' mode. ProgressForm is shown for the duration and disposed at the end.
     ''' </summary>
     Private Sub ProbeXY(ByVal XY As String, ByVal Y1 As Integer)
 
@@ -570,7 +570,7 @@ Public Class RulerForm
         Dim lineCount As Integer
 
         LastProbeY = Y1
-        My.Forms.Design1.Show()
+        My.Forms.ProgressForm.Show()
 
         'ShapeContainer生成
         Dim shapeContainerA As New Microsoft.VisualBasic.PowerPacks.ShapeContainer()
@@ -829,7 +829,7 @@ Public Class RulerForm
         Me.CmbBairitu.SelectionStart = Len(Me.CmbBairitu.Text)
         Me.CmbBairitu.SelectionLength = 0
 
-        My.Forms.Design1.Dispose()
+        My.Forms.ProgressForm.Dispose()
         Me.ChkIchi.Select()
         Me.BringToFront()
         Me.TopMost() = True

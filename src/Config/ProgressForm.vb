@@ -2,7 +2,7 @@ Namespace Config
 ''' <summary>
 ''' Shown while the ruler builds its ticks.
 ''' </summary>
-Public Class Design1
+Public Class ProgressForm
     Inherits System.Windows.Forms.Form
 
     Public Sub New()
