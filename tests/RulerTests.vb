@@ -222,7 +222,7 @@ Public Class RulerTests
         WhenShown(Function(f) TypeOf f Is OptionForm, Sub(f)
                                                           Dim options As OptionForm = DirectCast(f, OptionForm)
                                                           options.CmbBackColor.SelectedItem = "LightPink"
-                                                          options.TxtAlpha.Text = "80"
+                                                          options.TxtOpacity.Text = "80"
                                                           options.ChkRight.Checked = False
                                                           options.TxtLength.Text = "900"
                                                           options.TxtMoveSmall.Text = "2"
@@ -266,7 +266,7 @@ Public Class RulerTests
         Press(Form, 80, 200, MouseButtons.Right)
 
         Assert.Equal(760, Form.Height)
-        Assert.Equal(760, AppSettings.DefaultWidth)
+        Assert.Equal(760, AppSettings.RulerLength)
         Assert.Equal(saved, File.ReadAllText(IniPath("Option.ini")))
     End Sub
 

@@ -2,7 +2,7 @@ Imports System.Text
 
 Namespace Config
 ''' <summary>
-''' Holds the print settings as module-level fields shared by the whole program. The values in the
+''' Holds the ruler's settings as module-level fields shared by the whole program. The values in the
 ''' fields are used until something assigns them again.
 ''' </summary>
 Module AppSettings
@@ -13,53 +13,51 @@ Module AppSettings
     Declare Function WritePrivateProfileString Lib "KERNEL32.DLL" Alias "WritePrivateProfileStringA" (ByVal lpAppName As String, ByVal lpKeyName As String, ByVal lpString As String, ByVal lpFileName As String) As Integer
     Declare Function GetPrivateProfileString Lib "KERNEL32.DLL" Alias "GetPrivateProfileStringA" (ByVal lpAppName As String, ByVal lpKeyName As String, ByVal lpDefault As String, ByVal lpReturnedString As StringBuilder, ByVal nSize As Integer, ByVal lpFileName As String) As Integer
 
-    Public CellWidth As Integer            '丸数
+    ' The current scale's section of Scale_Spec.ini, Scale_NO:<ScaleNumber>, key by key.
 
-    Public CellLabel As String        '印刷するタイトル 
+    Public ScaleNumber As Integer
 
-    '文字のフォント設定
+    Public ScaleXYKubun As String
 
-    Public RowCount As Integer
-    Public ColumnCount As Integer
-    Public HeaderHeight As Integer
-    Public FooterHeight As Integer
-    Public FontName As String
-    Public TitleText As String
-    Public BorderWidth As Integer
-    Public SubtitleText As String
-    Public FooterText As String
+    Public ScaleMemoriN As Integer
+    Public ScaleMemoriS As Integer
+    Public ScaleMemoriW As Integer
+    Public ScaleMemoriE As Integer
+    Public FormCaption As String
+    Public FormBackColorName As String
+    Public FormOpacity As Integer
+    Public LengthComboInitItem As String
+    Public LengthComboValue As String
 
     ''' <summary>
-    ''' The margins are Double while the page sizes below are Integer. Values converted between them
-    ''' lose any fraction.
+    ''' The scale factor and the tick lengths are Double while the form's geometry below is Integer.
+    ''' Values converted between them lose any fraction.
     ''' </summary>
-    Public LeftMargin As Double '用紙のx
-    Public RightMargin As Double 'y
-    Public TopMargin As Double 'w
-    Public BottomMargin As Double 'h
+    Public ScaleFactor As Double
+    Public RightMargin As Double
+    Public MemoriLine0Length As Double
+    Public MemoriLine1Length As Double
 
-    Public ScaleFactor As Double   '最小単位の幅
-    Public ZoomFactor As Double   '最小単位の高さ
+    Public MemoriLine5Length As Double
+    Public MemoriLine10Length As Double
 
-    Public SectionName As String
-    Public KeyName As String
-    Public DefaultValue As String
-    Public FilePath As String
+    Public MemoriLine0Color As String
+    Public MemoriLine1Color As String
+    Public MemoriLine5Color As String
+    Public MemoriLine10Color As String
 
     Public EmptyText As String = ""
 
 
-    '以下、設定ファイルに書き込む値
+    ' The form's geometry at load and at each calibration.
 
-    '印刷データの文字
-
-    Public GridLineWidth As Integer
-    Public GridSpacing As Integer
-    Public PageWidth As Integer
-    Public PageHeight As Integer
+    Public FormTop As Integer
+    Public FormLeft As Integer
+    Public FormHeight As Integer
+    Public FormWidth As Integer
 
 
-    '以下 LargeLeft
+    ' Option.ini, section PCS分一オプション_Y.
 
     Public BackgroundColor As Color = Color.LightCyan
     ''' <summary>
@@ -70,34 +68,30 @@ Module AppSettings
     Public BackgroundGreen As Integer = 255
     Public BackgroundBlue As Integer = 255
     ''' <summary>
-    ''' An alpha of 65 out of 255 gives about 25% opacity.
+    ''' 透明度 in percent: 65 gives an Opacity of 0.65.
     ''' </summary>
-    Public BackgroundAlpha As Integer = 65
+    Public OpacityPercent As Integer = 65
 
-    Public BorderStyle As Integer = 12
-
-
-    '以下 LargeCenter
-
-    Public ShowGrid As Boolean = False
+    Public MemoriLayout As Integer = 12
 
 
-    'LargeRight ----------------------
-    '丸を黒か白か
-    Public ShowHeader As Boolean = False
+    Public ShowMemoriN As Boolean = False
 
 
-    Public ShowFooter As Boolean = True
-    Public ShowBorder As Boolean = True
+    Public ShowMemoriS As Boolean = False
 
 
-    Public DefaultWidth As Integer = 760
-    Public DefaultLineWeight As Integer = 1
-    Public DefaultPadding As Integer = 10
+    Public ShowMemoriW As Boolean = True
+    Public ShowMemoriE As Boolean = True
 
-    Public AutoFit As Boolean = True  '全体を印刷
 
-    'SmallLeft
+    Public RulerLength As Integer = 760
+    Public MoveStepSmall As Integer = 1
+    Public MoveStepLarge As Integer = 10
+
+    Public AutoFit As Boolean = True
+
+    ' The options dialog's choices, which become the settings above on OK.
 
     Public SecondaryColor As Color = Color.LightCyan
     ''' <summary>
@@ -107,29 +101,25 @@ Module AppSettings
     Public SecondaryRed As Integer = 192
     Public SecondaryGreen As Integer = 255
     Public SecondaryBlue As Integer = 255
-    Public SecondaryAlpha As Integer = 65
+    Public SecondaryOpacityPercent As Integer = 65
 
-    Public SecondaryBorderStyle As Integer = 12
+    Public SecondaryMemoriLayout As Integer = 12
 
-    '以下 SmllCenter
+    Public SecondaryShowMemoriN As Boolean = False
 
-    Public SecondaryShowGrid As Boolean = False
-
-    ' SmllRight -----------------------
-    '丸の中を黒か白
-    Public SecondaryShowHeader As Boolean = False
+    Public SecondaryShowMemoriS As Boolean = False
 
 
-    Public SecondaryShowFooter As Boolean = True '写真・注記・備考の枠
-    Public SecondaryShowBorder As Boolean = True '写真・注記・備考を印刷
+    Public SecondaryShowMemoriW As Boolean = True
+    Public SecondaryShowMemoriE As Boolean = True
 
     ''' <summary>
-    ''' These start equal to DefaultWidth, DefaultLineWeight and DefaultPadding but are separate
+    ''' These start equal to RulerLength, MoveStepSmall and MoveStepLarge but are separate
     ''' fields. Each set is read and changed on its own.
     ''' </summary>
-    Public SecondaryWidth As Integer = 760
-    Public SecondaryLineWeight As Integer = 1
-    Public SecondaryPadding As Integer = 10
+    Public SecondaryRulerLength As Integer = 760
+    Public SecondaryMoveStepSmall As Integer = 1
+    Public SecondaryMoveStepLarge As Integer = 10
 
 
     '設定ファイルに書き込む処理

@@ -26,7 +26,7 @@ Partial Class OptionForm
         Me.Label1 = New System.Windows.Forms.Label()
         Me.CmbBackColor = New System.Windows.Forms.ComboBox()
         Me.Label2 = New System.Windows.Forms.Label()
-        Me.TxtAlpha = New System.Windows.Forms.TextBox()
+        Me.TxtOpacity = New System.Windows.Forms.TextBox()
         Me.Label3 = New System.Windows.Forms.Label()
         Me.ChkLeft = New System.Windows.Forms.CheckBox()
         Me.ChkRight = New System.Windows.Forms.CheckBox()
@@ -63,12 +63,12 @@ Partial Class OptionForm
         Me.Label2.Size = New System.Drawing.Size(80, 15)
         Me.Label2.Text = "透明度 (%)"
         '
-        'TxtAlpha
+        'TxtOpacity
         '
-        Me.TxtAlpha.Location = New System.Drawing.Point(98, 40)
-        Me.TxtAlpha.Name = "TxtAlpha"
-        Me.TxtAlpha.Size = New System.Drawing.Size(60, 19)
-        Me.TxtAlpha.TabIndex = 1
+        Me.TxtOpacity.Location = New System.Drawing.Point(98, 40)
+        Me.TxtOpacity.Name = "TxtOpacity"
+        Me.TxtOpacity.Size = New System.Drawing.Size(60, 19)
+        Me.TxtOpacity.TabIndex = 1
         '
         'Label3
         '
@@ -163,7 +163,7 @@ Partial Class OptionForm
         Me.Controls.Add(Me.Label1)
         Me.Controls.Add(Me.CmbBackColor)
         Me.Controls.Add(Me.Label2)
-        Me.Controls.Add(Me.TxtAlpha)
+        Me.Controls.Add(Me.TxtOpacity)
         Me.Controls.Add(Me.Label3)
         Me.Controls.Add(Me.ChkLeft)
         Me.Controls.Add(Me.ChkRight)
@@ -190,7 +190,7 @@ Partial Class OptionForm
     Friend WithEvents Label1 As System.Windows.Forms.Label
     Friend WithEvents CmbBackColor As System.Windows.Forms.ComboBox
     Friend WithEvents Label2 As System.Windows.Forms.Label
-    Friend WithEvents TxtAlpha As System.Windows.Forms.TextBox
+    Friend WithEvents TxtOpacity As System.Windows.Forms.TextBox
     Friend WithEvents Label3 As System.Windows.Forms.Label
     Friend WithEvents ChkLeft As System.Windows.Forms.CheckBox
     Friend WithEvents ChkRight As System.Windows.Forms.CheckBox

@@ -14,12 +14,12 @@ Public Class OptionForm
 
         Me.CmbBackColor.SelectedIndex = -1
         Me.CmbBackColor.BackColor = AppSettings.BackgroundColor
-        Me.TxtAlpha.Text = CStr(AppSettings.BackgroundAlpha)
-        Me.ChkLeft.Checked = AppSettings.ShowFooter
-        Me.ChkRight.Checked = AppSettings.ShowBorder
-        Me.TxtLength.Text = CStr(AppSettings.DefaultWidth)
-        Me.TxtMoveSmall.Text = CStr(AppSettings.DefaultLineWeight)
-        Me.TxtMoveLarge.Text = CStr(AppSettings.DefaultPadding)
+        Me.TxtOpacity.Text = CStr(AppSettings.OpacityPercent)
+        Me.ChkLeft.Checked = AppSettings.ShowMemoriW
+        Me.ChkRight.Checked = AppSettings.ShowMemoriE
+        Me.TxtLength.Text = CStr(AppSettings.RulerLength)
+        Me.TxtMoveSmall.Text = CStr(AppSettings.MoveStepSmall)
+        Me.TxtMoveLarge.Text = CStr(AppSettings.MoveStepLarge)
     End Sub
 
     Private Sub BtnOK_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtnOK.Click
@@ -36,20 +36,20 @@ Public Class OptionForm
             AppSettings.SecondaryBlue = AppSettings.SecondaryColor.B
         End If
 
-        AppSettings.SecondaryAlpha = CInt(Val(Me.TxtAlpha.Text))
+        AppSettings.SecondaryOpacityPercent = CInt(Val(Me.TxtOpacity.Text))
 
         ' 4 is the left tick column, 8 the right one and 12 both.
-        AppSettings.SecondaryShowFooter = Me.ChkLeft.Checked
-        AppSettings.SecondaryShowBorder = Me.ChkRight.Checked
-        AppSettings.SecondaryBorderStyle = 0
-        If Me.ChkLeft.Checked Then AppSettings.SecondaryBorderStyle += 4
-        If Me.ChkRight.Checked Then AppSettings.SecondaryBorderStyle += 8
-        AppSettings.SecondaryShowGrid = AppSettings.ShowGrid
-        AppSettings.SecondaryShowHeader = AppSettings.ShowHeader
+        AppSettings.SecondaryShowMemoriW = Me.ChkLeft.Checked
+        AppSettings.SecondaryShowMemoriE = Me.ChkRight.Checked
+        AppSettings.SecondaryMemoriLayout = 0
+        If Me.ChkLeft.Checked Then AppSettings.SecondaryMemoriLayout += 4
+        If Me.ChkRight.Checked Then AppSettings.SecondaryMemoriLayout += 8
+        AppSettings.SecondaryShowMemoriN = AppSettings.ShowMemoriN
+        AppSettings.SecondaryShowMemoriS = AppSettings.ShowMemoriS
 
-        AppSettings.SecondaryWidth = CInt(Val(Me.TxtLength.Text))
-        AppSettings.SecondaryLineWeight = CInt(Val(Me.TxtMoveSmall.Text))
-        AppSettings.SecondaryPadding = CInt(Val(Me.TxtMoveLarge.Text))
+        AppSettings.SecondaryRulerLength = CInt(Val(Me.TxtLength.Text))
+        AppSettings.SecondaryMoveStepSmall = CInt(Val(Me.TxtMoveSmall.Text))
+        AppSettings.SecondaryMoveStepLarge = CInt(Val(Me.TxtMoveLarge.Text))
 
         Me.DialogResult = System.Windows.Forms.DialogResult.OK
     End Sub

@@ -173,26 +173,26 @@ Public Class RulerForm
         OptionFilePath = AppPath & "\Option.ini"
         ReadOptionCollect(OptionFilePath, 0)
 
-        ' DefaultWidth holds the ruler length read from the 定規_長さ key and is applied to the
+        ' RulerLength holds the ruler length read from the 定規_長さ key and is applied to the
         ' height, because the ruler stands vertically.
-        Me.Height = AppSettings.DefaultWidth
+        Me.Height = AppSettings.RulerLength
 
-        If AppSettings.BorderStyle <= 0 Then
-            AppSettings.ShowFooter = True : AppSettings.ShowBorder = True
+        If AppSettings.MemoriLayout <= 0 Then
+            AppSettings.ShowMemoriW = True : AppSettings.ShowMemoriE = True
         End If
 
-        If Not AppSettings.ShowFooter And Not AppSettings.ShowBorder Then
-            AppSettings.ShowFooter = True : AppSettings.ShowBorder = True
+        If Not AppSettings.ShowMemoriW And Not AppSettings.ShowMemoriE Then
+            AppSettings.ShowMemoriW = True : AppSettings.ShowMemoriE = True
         End If
 
-        ' Layout code: 4 means the left tick column (ShowFooter, ListC1), 8 means the right column
-        ' (ShowBorder, ListA2), and 12 means both. The two guards above ensure at least one flag
+        ' Layout code: 4 means the left tick column (ShowMemoriW, ListC1), 8 means the right column
+        ' (ShowMemoriE, ListA2), and 12 means both. The two guards above ensure at least one flag
         ' is set, so only 4, 8 or 12 reach the Select.
-        AppSettings.BorderStyle = 0
-        If AppSettings.ShowFooter Then AppSettings.BorderStyle += 4
-        If AppSettings.ShowBorder Then AppSettings.BorderStyle += 8
+        AppSettings.MemoriLayout = 0
+        If AppSettings.ShowMemoriW Then AppSettings.MemoriLayout += 4
+        If AppSettings.ShowMemoriE Then AppSettings.MemoriLayout += 8
 
-        Select Case AppSettings.BorderStyle
+        Select Case AppSettings.MemoriLayout
             ' Left column only: the form is 40 px narrower and the right-hand zero label is
             ' hidden.
             Case 4
@@ -212,8 +212,8 @@ Public Class RulerForm
                 Me.Label20.Visible = True
                 Me.Label0.Left = 111 - (160 - Me.Width)
             Case Else
-                AppSettings.BorderStyle = 12
-                AppSettings.ShowFooter = True : AppSettings.ShowBorder = True
+                AppSettings.MemoriLayout = 12
+                AppSettings.ShowMemoriW = True : AppSettings.ShowMemoriE = True
                 Me.Width = 160
                 MemoriOption(0)
                 Me.Label20.Visible = True
@@ -222,27 +222,26 @@ Public Class RulerForm
 
         Me.LineShape0.X2 = Me.Width 'フォームの幅と同じ長さの線にする
         Me.BackColor = AppSettings.BackgroundColor
-        Me.Opacity = AppSettings.BackgroundAlpha / 100
+        Me.Opacity = AppSettings.OpacityPercent / 100
 
         '長さを設定
-        Me.Height = AppSettings.DefaultWidth
+        Me.Height = AppSettings.RulerLength
 
         ' The zero line sits 10 px above the bottom edge. Every tick and length is measured from
         ' it, and the labels sit 16 px above it.
-        Me.LineShape0.Y1 = AppSettings.DefaultWidth - 10     'LineShape0のY座標を変更。横線の高さが決定
+        Me.LineShape0.Y1 = AppSettings.RulerLength - 10     'LineShape0のY座標を変更。横線の高さが決定
         Me.LineShape0.Y2 = Me.LineShape0.Y1
 
-        Me.Label0.Top = AppSettings.DefaultWidth - 26        'Label0の位置
-        Me.Label20.Top = AppSettings.DefaultWidth - 26       '０(ゼロ)の点
+        Me.Label0.Top = AppSettings.RulerLength - 26        'Label0の位置
+        Me.Label20.Top = AppSettings.RulerLength - 26       '０(ゼロ)の点
 
         Me.Refresh()
 
-        ' Snapshot of the form's geometry: GridLineWidth = Top, GridSpacing = Left, PageWidth =
-        ' Height and PageHeight = Width.
-        AppSettings.GridLineWidth = Me.Top : AppSettings.GridSpacing = Me.Left : AppSettings.PageWidth = Me.Height : AppSettings.PageHeight = Me.Width
+        ' Snapshot of the form's geometry.
+        AppSettings.FormTop = Me.Top : AppSettings.FormLeft = Me.Left : AppSettings.FormHeight = Me.Height : AppSettings.FormWidth = Me.Width
 
         LabelMove.Text = ""
-        AppSettings.SubtitleText = ""
+        AppSettings.LengthComboInitItem = ""
         Me.CmbBairitu.Text = ""
         Me.CmbKijunLength.Text = ""
         PrevScaleFactor = 0
@@ -295,13 +294,13 @@ Public Class RulerForm
                 ReadScaleSpec(SpecFilePath, CInt(CommandArgs(1)))
                 ' Combo items are right-aligned to three characters, so 50 must become " 50" to
                 ' match an item.
-                Me.CmbBairitu.SelectedItem = Microsoft.VisualBasic.Right("   " & Format(AppSettings.LeftMargin, "##0"), 3)
+                Me.CmbBairitu.SelectedItem = Microsoft.VisualBasic.Right("   " & Format(AppSettings.ScaleFactor, "##0"), 3)
                 Me.Cursor = Cursors.Default
             End If
 
         End If
 
-        Me.Text = AppSettings.FontName
+        Me.Text = AppSettings.FormCaption
 
         Me.BackColor = AppSettings.BackgroundColor
 
@@ -311,19 +310,19 @@ Public Class RulerForm
         Me.LblMessage.BackColor = AppSettings.BackgroundColor
         Me.ChkIchi.BackColor = AppSettings.BackgroundColor
         Me.ChkSize.BackColor = AppSettings.BackgroundColor
-        Me.Opacity = AppSettings.BackgroundAlpha / 100
+        Me.Opacity = AppSettings.OpacityPercent / 100
 
         If CommandArgCount >= 2 Then
-            BairituText = CStr(AppSettings.LeftMargin)
-            If Me.CmbBairitu.Items.Contains(CStr(AppSettings.LeftMargin)) Then Me.CmbBairitu.SelectedItem = CStr(AppSettings.LeftMargin)
+            BairituText = CStr(AppSettings.ScaleFactor)
+            If Me.CmbBairitu.Items.Contains(CStr(AppSettings.ScaleFactor)) Then Me.CmbBairitu.SelectedItem = CStr(AppSettings.ScaleFactor)
         End If
         ' Base-length items are five characters with leading spaces. For example, 4000 must become
         ' " 4000" to be found.
-        Me.CmbKijunLength.SelectedItem = Microsoft.VisualBasic.Right(Space(5) & Val(AppSettings.SubtitleText), 5)
+        Me.CmbKijunLength.SelectedItem = Microsoft.VisualBasic.Right(Space(5) & Val(AppSettings.LengthComboInitItem), 5)
         KijunLength = Val(Me.CmbKijunLength.Text)
 
         If Val(Me.CmbKijunLength.Text) <= 0 Then
-            Me.CmbKijunLength.Text = Microsoft.VisualBasic.Right(Space(5) & Val(AppSettings.SubtitleText), 5)
+            Me.CmbKijunLength.Text = Microsoft.VisualBasic.Right(Space(5) & Val(AppSettings.LengthComboInitItem), 5)
         End If
 
         Me.LblLengthDisplay.Text = ""
@@ -400,44 +399,44 @@ Public Class RulerForm
                     Me.ChkSize.BackColor = AppSettings.BackgroundColor
                 End If
 
-                AppSettings.BackgroundAlpha = AppSettings.SecondaryAlpha
-                Me.Opacity = AppSettings.BackgroundAlpha / 100
+                AppSettings.OpacityPercent = AppSettings.SecondaryOpacityPercent
+                Me.Opacity = AppSettings.OpacityPercent / 100
 
-                AppSettings.DefaultLineWeight = AppSettings.SecondaryLineWeight
-                AppSettings.DefaultPadding = AppSettings.SecondaryPadding
+                AppSettings.MoveStepSmall = AppSettings.SecondaryMoveStepSmall
+                AppSettings.MoveStepLarge = AppSettings.SecondaryMoveStepLarge
                 ' The arrow-key step follows the small move amount. Shift switches it to
-                ' DefaultPadding.
-                MoveStep = AppSettings.DefaultLineWeight
+                ' MoveStepLarge.
+                MoveStep = AppSettings.MoveStepSmall
 
-                Me.Height = AppSettings.SecondaryWidth
-                LineShape0.Y1 = AppSettings.SecondaryWidth - 10
+                Me.Height = AppSettings.SecondaryRulerLength
+                LineShape0.Y1 = AppSettings.SecondaryRulerLength - 10
                 LineShape0.Y2 = Me.LineShape0.Y1
-                Me.Label0.Top = AppSettings.SecondaryWidth - 26        'Label0の位置
-                Me.Label20.Top = AppSettings.SecondaryWidth - 26       '０(ゼロ)の点
+                Me.Label0.Top = AppSettings.SecondaryRulerLength - 26        'Label0の位置
+                Me.Label20.Top = AppSettings.SecondaryRulerLength - 26       '０(ゼロ)の点
                 Me.Refresh()
 
-                If AppSettings.BorderStyle <> AppSettings.SecondaryBorderStyle Or AppSettings.DefaultWidth <> AppSettings.SecondaryWidth Then
-                    AppSettings.BorderStyle = AppSettings.SecondaryBorderStyle : AppSettings.ShowGrid = AppSettings.SecondaryShowGrid : AppSettings.ShowHeader = AppSettings.SecondaryShowHeader
-                    AppSettings.ShowFooter = AppSettings.SecondaryShowFooter : AppSettings.ShowBorder = AppSettings.SecondaryShowBorder
+                If AppSettings.MemoriLayout <> AppSettings.SecondaryMemoriLayout Or AppSettings.RulerLength <> AppSettings.SecondaryRulerLength Then
+                    AppSettings.MemoriLayout = AppSettings.SecondaryMemoriLayout : AppSettings.ShowMemoriN = AppSettings.SecondaryShowMemoriN : AppSettings.ShowMemoriS = AppSettings.SecondaryShowMemoriS
+                    AppSettings.ShowMemoriW = AppSettings.SecondaryShowMemoriW : AppSettings.ShowMemoriE = AppSettings.SecondaryShowMemoriE
 
                     ' Ticks are rebuilt only when both a scale and a base length are set.
                     ' Otherwise there is no pitch to draw.
                     If Val(Me.CmbBairitu.Text) > 0 And Val(Me.CmbKijunLength.Text) > 0 Then
 
-                        If AppSettings.BorderStyle <= 0 Then
-                            AppSettings.ShowFooter = True : AppSettings.ShowBorder = True
+                        If AppSettings.MemoriLayout <= 0 Then
+                            AppSettings.ShowMemoriW = True : AppSettings.ShowMemoriE = True
                         End If
 
-                        If Not AppSettings.ShowFooter And Not AppSettings.ShowBorder Then
-                            AppSettings.ShowFooter = True : AppSettings.ShowBorder = True
+                        If Not AppSettings.ShowMemoriW And Not AppSettings.ShowMemoriE Then
+                            AppSettings.ShowMemoriW = True : AppSettings.ShowMemoriE = True
                         End If
 
-                        AppSettings.BorderStyle = 0
-                        If AppSettings.ShowFooter Then AppSettings.BorderStyle += 4
-                        If AppSettings.ShowBorder Then AppSettings.BorderStyle += 8
+                        AppSettings.MemoriLayout = 0
+                        If AppSettings.ShowMemoriW Then AppSettings.MemoriLayout += 4
+                        If AppSettings.ShowMemoriE Then AppSettings.MemoriLayout += 8
 
                         Me.Label0.Visible = True : Me.Label20.Visible = True
-                        Select Case AppSettings.BorderStyle
+                        Select Case AppSettings.MemoriLayout
 
                             Case 4
                                 Me.Width = 120
@@ -454,8 +453,8 @@ Public Class RulerForm
                                 Me.Label20.Visible = True
                                 Me.Label0.Left = 111
                             Case Else
-                                AppSettings.BorderStyle = 12
-                                AppSettings.ShowFooter = True : AppSettings.ShowBorder = True
+                                AppSettings.MemoriLayout = 12
+                                AppSettings.ShowMemoriW = True : AppSettings.ShowMemoriE = True
                                 Me.Width = 160
                                 MemoriOption(0)
                                 Me.Label20.Visible = True
@@ -474,7 +473,7 @@ Public Class RulerForm
 
                 End If
 
-                AppSettings.DefaultWidth = AppSettings.SecondaryWidth
+                AppSettings.RulerLength = AppSettings.SecondaryRulerLength
                 ' Option changes are written to Option.ini only on this path.
                 EditOptionCollectY(OptionFilePath, 0)
 
@@ -542,7 +541,7 @@ Public Class RulerForm
                 ' positive.
                 MemoriPitch = PointLength * 10 / KijunLength
 
-                AppSettings.GridLineWidth = Me.Top : AppSettings.GridSpacing = Me.Left : AppSettings.PageWidth = Me.Height : AppSettings.PageHeight = Me.Width
+                AppSettings.FormTop = Me.Top : AppSettings.FormLeft = Me.Left : AppSettings.FormHeight = Me.Height : AppSettings.FormWidth = Me.Width
                 ' Cleared so ProbeXY uses the pitch just measured instead of reloading and
                 ' rescaling the saved one.
                 bln_ScaleCreated = False
@@ -626,7 +625,7 @@ Public Class RulerForm
         ' makes the quotient infinite and CInt then throws OverflowException.
         lineCount = CInt(Screen.PrimaryScreen.WorkingArea.Height / (MemoriPitch * 10))
 
-        If AppSettings.ShowBorder = True Then
+        If AppSettings.ShowMemoriE = True Then
             '右側の目盛ラインの作成
             ReDim ListA2(lineCount - 1)
             For i = 0 To ListA2.Length - 1
@@ -683,7 +682,7 @@ Public Class RulerForm
             ReDim ListA2(0)
         End If
 
-        If AppSettings.ShowFooter = True Then
+        If AppSettings.ShowMemoriW = True Then
             '左側の目盛ラインの作成
             ReDim ListC1(lineCount - 1)
             For i = 0 To ListC1.Length - 1
@@ -733,7 +732,7 @@ Public Class RulerForm
         '------数字表示------
         lineMAIN = lineCount \ 10 + 1
 
-        If AppSettings.ShowBorder = True Then
+        If AppSettings.ShowMemoriE = True Then
             '数字生成Label配列を生成
 
             ReDim ListB2(lineMAIN - 1)
@@ -772,7 +771,7 @@ Public Class RulerForm
             ReDim ListB2(0)
         End If
 
-        If AppSettings.ShowFooter = True Then
+        If AppSettings.ShowMemoriW = True Then
 
             ReDim ListD1(lineMAIN - 1)
             For i = 1 To ListD1.Length - 1
@@ -818,9 +817,9 @@ Public Class RulerForm
         bln_MemoriDrawn = True
         KeyMoveEnabled = True
 
-        ' The scale is saved under the section named by AppSettings.CellWidth. ReadScaleSpec sets
-        ' CellWidth only for a numbered scale.
-        SavePoint_AddOnControls(SpecFilePath, AppSettings.CellWidth)
+        ' The scale is saved under the section named by AppSettings.ScaleNumber. ReadScaleSpec sets
+        ' ScaleNumber only for a numbered scale.
+        SavePoint_AddOnControls(SpecFilePath, AppSettings.ScaleNumber)
         bln_ScaleCreated = True
         ' Recorded so the next rebuild can convert pitch and count by the ratio of new to previous
         ' scale.
@@ -1022,7 +1021,7 @@ Public Class RulerForm
 
             ' The new height becomes the ruler length, and the zero line and zero labels follow
             ' it, keeping Label0 at Height - 26 as in Load.
-            AppSettings.DefaultWidth = Me.Height
+            AppSettings.RulerLength = Me.Height
             LineShape0.Y1 = Me.Height - 10
             Me.LineShape0.Y2 = Me.LineShape0.Y1
             Me.Label0.Top = Me.LineShape0.Y1 - 16
@@ -1067,7 +1066,7 @@ Public Class RulerForm
         If ChkSize.Checked Then Exit Sub
         Dim i As Integer
 
-        If AppSettings.ShowBorder Then
+        If AppSettings.ShowMemoriE Then
             For i = 0 To ListA2.Length - 1
                 If sender.Equals(ListA2(i)) Then
 
@@ -1092,7 +1091,7 @@ Public Class RulerForm
             Next
         End If
 
-        If AppSettings.ShowFooter Then
+        If AppSettings.ShowMemoriW Then
             For i = 0 To ListC1.Length - 1
                 If sender.Equals(ListC1(i)) Then
 
@@ -1123,7 +1122,7 @@ Public Class RulerForm
 
         Dim i As Integer
 
-        If AppSettings.ShowBorder Then
+        If AppSettings.ShowMemoriE Then
             For i = 0 To ListA2.Length - 1
                 If sender.Equals(ListA2(i)) Then
 
@@ -1153,7 +1152,7 @@ Public Class RulerForm
 
         End If
 
-        If AppSettings.ShowFooter Then
+        If AppSettings.ShowMemoriW Then
             For i = 0 To ListC1.Length - 1
                 If sender.Equals(ListC1(i)) Then
 
@@ -1268,7 +1267,7 @@ Public Class RulerForm
         If e.KeyCode = Keys.ShiftKey Then
 
             keyShift = True
-            MoveStep = AppSettings.DefaultPadding
+            MoveStep = AppSettings.MoveStepLarge
             Exit Sub
         End If
 
@@ -1366,7 +1365,7 @@ Public Class RulerForm
 
         If e.KeyCode = Keys.ShiftKey Then
             keyShift = False
-            MoveStep = AppSettings.DefaultLineWeight
+            MoveStep = AppSettings.MoveStepSmall
 
         End If
 
@@ -1381,64 +1380,64 @@ Public Class RulerForm
         Dim ret As String = ""
 
         If ScaleNo = 0 Then
-            AppSettings.CellLabel = AppSettings.ReadIniValue("Scale_NO:0", "Scale_XY_Kubun", "X", SpecFilePath)
+            AppSettings.ScaleXYKubun = AppSettings.ReadIniValue("Scale_NO:0", "Scale_XY_Kubun", "X", SpecFilePath)
             ' CInt without Val, so a non-numeric value in section 0 throws InvalidCastException.
-            AppSettings.RowCount = CInt(AppSettings.ReadIniValue("Scale_NO:0", "Scale_Memori_N", "0", SpecFilePath))
-            AppSettings.ColumnCount = CInt(AppSettings.ReadIniValue("Scale_NO:0", "Scale_Memori_S", "0", SpecFilePath))
-            AppSettings.HeaderHeight = CInt(AppSettings.ReadIniValue("Scale_NO:0", "Scale_Memori_W", "1", SpecFilePath))
-            AppSettings.FooterHeight = CInt(AppSettings.ReadIniValue("Scale_NO:0", "Scale_Memori_E", "1", SpecFilePath))
-            AppSettings.FontName = AppSettings.ReadIniValue("Scale_NO:0", "Form_Caption_String", "PCS 分一x", SpecFilePath)
-            AppSettings.TitleText = AppSettings.ReadIniValue("Scale_NO:0", "Form_Back_Color", "LightCyan", SpecFilePath)
-            AppSettings.BorderWidth = CInt(AppSettings.ReadIniValue("Scale_NO:0", "Form_Opacity_100", "65", SpecFilePath))
-            AppSettings.LeftMargin = CDbl(AppSettings.ReadIniValue("Scale_NO:0", "Scale_Factor", "100", SpecFilePath))
+            AppSettings.ScaleMemoriN = CInt(AppSettings.ReadIniValue("Scale_NO:0", "Scale_Memori_N", "0", SpecFilePath))
+            AppSettings.ScaleMemoriS = CInt(AppSettings.ReadIniValue("Scale_NO:0", "Scale_Memori_S", "0", SpecFilePath))
+            AppSettings.ScaleMemoriW = CInt(AppSettings.ReadIniValue("Scale_NO:0", "Scale_Memori_W", "1", SpecFilePath))
+            AppSettings.ScaleMemoriE = CInt(AppSettings.ReadIniValue("Scale_NO:0", "Scale_Memori_E", "1", SpecFilePath))
+            AppSettings.FormCaption = AppSettings.ReadIniValue("Scale_NO:0", "Form_Caption_String", "PCS 分一x", SpecFilePath)
+            AppSettings.FormBackColorName = AppSettings.ReadIniValue("Scale_NO:0", "Form_Back_Color", "LightCyan", SpecFilePath)
+            AppSettings.FormOpacity = CInt(AppSettings.ReadIniValue("Scale_NO:0", "Form_Opacity_100", "65", SpecFilePath))
+            AppSettings.ScaleFactor = CDbl(AppSettings.ReadIniValue("Scale_NO:0", "Scale_Factor", "100", SpecFilePath))
             MemoriPitch = Val(AppSettings.ReadIniValue("Scale_NO:0", "Memori_Pitch", "0.75", SpecFilePath))
             PointLength = Val(AppSettings.ReadIniValue("Scale_NO:0", "Point_Length", "300.0", SpecFilePath))
-            AppSettings.TopMargin = Val(AppSettings.ReadIniValue("Scale_NO:0", "MemoriLine0_Length", "0.0", SpecFilePath))
-            AppSettings.BottomMargin = Val(AppSettings.ReadIniValue("Scale_NO:0", "MemoriLine1_Length", "0.0", SpecFilePath))
-            AppSettings.ScaleFactor = Val(AppSettings.ReadIniValue("Scale_NO:0", "MemoriLine5_Length", "0.0", SpecFilePath))
-            AppSettings.ZoomFactor = Val(AppSettings.ReadIniValue("Scale_NO:0", "MemoriLine10_Length", "0.0", SpecFilePath))
-            AppSettings.SectionName = AppSettings.ReadIniValue("Scale_NO:0", "MemoriLine0_Color", "", SpecFilePath)
-            AppSettings.KeyName = AppSettings.ReadIniValue("Scale_NO:0", "MemoriLine1_Color", "", SpecFilePath)
-            AppSettings.DefaultValue = AppSettings.ReadIniValue("Scale_NO:0", "MemoriLine5_Color", "", SpecFilePath)
-            AppSettings.FilePath = AppSettings.ReadIniValue("Scale_NO:0", "MemoriLine10_Color", "", SpecFilePath)
+            AppSettings.MemoriLine0Length = Val(AppSettings.ReadIniValue("Scale_NO:0", "MemoriLine0_Length", "0.0", SpecFilePath))
+            AppSettings.MemoriLine1Length = Val(AppSettings.ReadIniValue("Scale_NO:0", "MemoriLine1_Length", "0.0", SpecFilePath))
+            AppSettings.MemoriLine5Length = Val(AppSettings.ReadIniValue("Scale_NO:0", "MemoriLine5_Length", "0.0", SpecFilePath))
+            AppSettings.MemoriLine10Length = Val(AppSettings.ReadIniValue("Scale_NO:0", "MemoriLine10_Length", "0.0", SpecFilePath))
+            AppSettings.MemoriLine0Color = AppSettings.ReadIniValue("Scale_NO:0", "MemoriLine0_Color", "", SpecFilePath)
+            AppSettings.MemoriLine1Color = AppSettings.ReadIniValue("Scale_NO:0", "MemoriLine1_Color", "", SpecFilePath)
+            AppSettings.MemoriLine5Color = AppSettings.ReadIniValue("Scale_NO:0", "MemoriLine5_Color", "", SpecFilePath)
+            AppSettings.MemoriLine10Color = AppSettings.ReadIniValue("Scale_NO:0", "MemoriLine10_Color", "", SpecFilePath)
         Else
-            AppSettings.CellWidth = ScaleNo
-            AppSettings.CellLabel = AppSettings.ReadIniValue("Scale_NO:" & ScaleNo, "Scale_XY_Kubun", "", SpecFilePath)
-            AppSettings.RowCount = CInt(Val(AppSettings.ReadIniValue("Scale_NO:" & ScaleNo, "Scale_Memori_N", "", SpecFilePath)))
-            AppSettings.ColumnCount = CInt(Val(AppSettings.ReadIniValue("Scale_NO:" & ScaleNo, "Scale_Memori_S", "", SpecFilePath)))
-            AppSettings.HeaderHeight = CInt(Val(AppSettings.ReadIniValue("Scale_NO:" & ScaleNo, "Scale_Memori_W", "", SpecFilePath)))
-            AppSettings.FooterHeight = CInt(Val(AppSettings.ReadIniValue("Scale_NO:" & ScaleNo, "Scale_Memori_E", "", SpecFilePath)))
-            AppSettings.FontName = AppSettings.ReadIniValue("Scale_NO:" & ScaleNo, "Form_Caption_String", "PCS 分一x", SpecFilePath)
-            AppSettings.TitleText = AppSettings.ReadIniValue("Scale_NO:" & ScaleNo, "Form_Back_Color", "", SpecFilePath)
-            AppSettings.BorderWidth = CInt(Val(AppSettings.ReadIniValue("Scale_NO:" & ScaleNo, "Form_Opacity_100", "", SpecFilePath)))
-            AppSettings.SubtitleText = AppSettings.ReadIniValue("Scale_NO:" & ScaleNo, "LengthCombo_InitItem", "", SpecFilePath)
+            AppSettings.ScaleNumber = ScaleNo
+            AppSettings.ScaleXYKubun = AppSettings.ReadIniValue("Scale_NO:" & ScaleNo, "Scale_XY_Kubun", "", SpecFilePath)
+            AppSettings.ScaleMemoriN = CInt(Val(AppSettings.ReadIniValue("Scale_NO:" & ScaleNo, "Scale_Memori_N", "", SpecFilePath)))
+            AppSettings.ScaleMemoriS = CInt(Val(AppSettings.ReadIniValue("Scale_NO:" & ScaleNo, "Scale_Memori_S", "", SpecFilePath)))
+            AppSettings.ScaleMemoriW = CInt(Val(AppSettings.ReadIniValue("Scale_NO:" & ScaleNo, "Scale_Memori_W", "", SpecFilePath)))
+            AppSettings.ScaleMemoriE = CInt(Val(AppSettings.ReadIniValue("Scale_NO:" & ScaleNo, "Scale_Memori_E", "", SpecFilePath)))
+            AppSettings.FormCaption = AppSettings.ReadIniValue("Scale_NO:" & ScaleNo, "Form_Caption_String", "PCS 分一x", SpecFilePath)
+            AppSettings.FormBackColorName = AppSettings.ReadIniValue("Scale_NO:" & ScaleNo, "Form_Back_Color", "", SpecFilePath)
+            AppSettings.FormOpacity = CInt(Val(AppSettings.ReadIniValue("Scale_NO:" & ScaleNo, "Form_Opacity_100", "", SpecFilePath)))
+            AppSettings.LengthComboInitItem = AppSettings.ReadIniValue("Scale_NO:" & ScaleNo, "LengthCombo_InitItem", "", SpecFilePath)
             ' Five characters or fewer gain a leading space to match the right-aligned combo
             ' items. For example, "4000" becomes " 4000", and " 4 m" becomes " 4".
-            If Len(AppSettings.SubtitleText) <= 5 Then
-                AppSettings.SubtitleText = " " & Val(AppSettings.SubtitleText)
+            If Len(AppSettings.LengthComboInitItem) <= 5 Then
+                AppSettings.LengthComboInitItem = " " & Val(AppSettings.LengthComboInitItem)
             Else
-                AppSettings.SubtitleText = CStr(Val(AppSettings.SubtitleText))
+                AppSettings.LengthComboInitItem = CStr(Val(AppSettings.LengthComboInitItem))
             End If
-            AppSettings.FooterText = AppSettings.ReadIniValue("Scale_NO:" & ScaleNo, "LengthCombo_Value", "", SpecFilePath)
-            If Len(AppSettings.FooterText) <= 5 Then
-                AppSettings.FooterText = " " & Val(AppSettings.FooterText)
+            AppSettings.LengthComboValue = AppSettings.ReadIniValue("Scale_NO:" & ScaleNo, "LengthCombo_Value", "", SpecFilePath)
+            If Len(AppSettings.LengthComboValue) <= 5 Then
+                AppSettings.LengthComboValue = " " & Val(AppSettings.LengthComboValue)
             Else
-                AppSettings.FooterText = CStr(Val(AppSettings.FooterText))
+                AppSettings.LengthComboValue = CStr(Val(AppSettings.LengthComboValue))
             End If
-            Me.CmbKijunLength.Text = AppSettings.FooterText
+            Me.CmbKijunLength.Text = AppSettings.LengthComboValue
             Me.Refresh()
-            AppSettings.LeftMargin = CDbl(AppSettings.ReadIniValue("Scale_NO:" & ScaleNo, "Scale_Factor", "", SpecFilePath))
-            Me.CmbBairitu.Text = CStr(AppSettings.LeftMargin)
+            AppSettings.ScaleFactor = CDbl(AppSettings.ReadIniValue("Scale_NO:" & ScaleNo, "Scale_Factor", "", SpecFilePath))
+            Me.CmbBairitu.Text = CStr(AppSettings.ScaleFactor)
             MemoriPitch = Val(AppSettings.ReadIniValue("Scale_NO:" & ScaleNo, "Memori_Pitch", "", SpecFilePath))
             PointLength = Val(AppSettings.ReadIniValue("Scale_NO:" & ScaleNo, "Point_Length", "", SpecFilePath))
-            AppSettings.TopMargin = Val(AppSettings.ReadIniValue("Scale_NO:" & ScaleNo, "MemoriLine0_Length", "", SpecFilePath))
-            AppSettings.BottomMargin = Val(AppSettings.ReadIniValue("Scale_NO:" & ScaleNo, "MemoriLine1_Length", "", SpecFilePath))
-            AppSettings.ScaleFactor = Val(AppSettings.ReadIniValue("Scale_NO:" & ScaleNo, "MemoriLine5_Length", "", SpecFilePath))
-            AppSettings.ZoomFactor = Val(AppSettings.ReadIniValue("Scale_NO:" & ScaleNo, "MemoriLine10_Length", "", SpecFilePath))
-            AppSettings.SectionName = AppSettings.ReadIniValue("Scale_NO:" & ScaleNo, "MemoriLine0_Color", "", SpecFilePath)
-            AppSettings.KeyName = AppSettings.ReadIniValue("Scale_NO:" & ScaleNo, "MemoriLine1_Color", "", SpecFilePath)
-            AppSettings.DefaultValue = AppSettings.ReadIniValue("Scale_NO:" & ScaleNo, "MemoriLine5_Color", "", SpecFilePath)
-            AppSettings.FilePath = AppSettings.ReadIniValue("Scale_NO:" & ScaleNo, "MemoriLine10_Color", "", SpecFilePath)
+            AppSettings.MemoriLine0Length = Val(AppSettings.ReadIniValue("Scale_NO:" & ScaleNo, "MemoriLine0_Length", "", SpecFilePath))
+            AppSettings.MemoriLine1Length = Val(AppSettings.ReadIniValue("Scale_NO:" & ScaleNo, "MemoriLine1_Length", "", SpecFilePath))
+            AppSettings.MemoriLine5Length = Val(AppSettings.ReadIniValue("Scale_NO:" & ScaleNo, "MemoriLine5_Length", "", SpecFilePath))
+            AppSettings.MemoriLine10Length = Val(AppSettings.ReadIniValue("Scale_NO:" & ScaleNo, "MemoriLine10_Length", "", SpecFilePath))
+            AppSettings.MemoriLine0Color = AppSettings.ReadIniValue("Scale_NO:" & ScaleNo, "MemoriLine0_Color", "", SpecFilePath)
+            AppSettings.MemoriLine1Color = AppSettings.ReadIniValue("Scale_NO:" & ScaleNo, "MemoriLine1_Color", "", SpecFilePath)
+            AppSettings.MemoriLine5Color = AppSettings.ReadIniValue("Scale_NO:" & ScaleNo, "MemoriLine5_Color", "", SpecFilePath)
+            AppSettings.MemoriLine10Color = AppSettings.ReadIniValue("Scale_NO:" & ScaleNo, "MemoriLine10_Color", "", SpecFilePath)
         End If
 
         Return ret
@@ -1485,27 +1484,27 @@ Public Class RulerForm
         Dim ret As Integer = -1
 
         ret = AppSettings.WriteIniValue("Scale_NO:" & ScaleNo, "NO", CStr(ScaleNo), SpecFilePath)
-        ret = AppSettings.WriteIniValue("Scale_NO:" & ScaleNo, "Scale_XY_Kubun", AppSettings.CellLabel, SpecFilePath)
-        ret = AppSettings.WriteIniValue("Scale_NO:" & ScaleNo, "Scale_Memori_N", CStr(AppSettings.RowCount), SpecFilePath)
-        ret = AppSettings.WriteIniValue("Scale_NO:" & ScaleNo, "Scale_Memori_S", CStr(AppSettings.ColumnCount), SpecFilePath)
-        ret = AppSettings.WriteIniValue("Scale_NO:" & ScaleNo, "Scale_Memori_W", CStr(AppSettings.HeaderHeight), SpecFilePath)
-        ret = AppSettings.WriteIniValue("Scale_NO:" & ScaleNo, "Scale_Memori_E", CStr(AppSettings.FooterHeight), SpecFilePath)
-        ret = AppSettings.WriteIniValue("Scale_NO:" & ScaleNo, "Form_Back_Color", AppSettings.TitleText, SpecFilePath)
-        ret = AppSettings.WriteIniValue("Scale_NO:" & ScaleNo, "Form_Opacity_100", CStr(AppSettings.BorderWidth), SpecFilePath)
+        ret = AppSettings.WriteIniValue("Scale_NO:" & ScaleNo, "Scale_XY_Kubun", AppSettings.ScaleXYKubun, SpecFilePath)
+        ret = AppSettings.WriteIniValue("Scale_NO:" & ScaleNo, "Scale_Memori_N", CStr(AppSettings.ScaleMemoriN), SpecFilePath)
+        ret = AppSettings.WriteIniValue("Scale_NO:" & ScaleNo, "Scale_Memori_S", CStr(AppSettings.ScaleMemoriS), SpecFilePath)
+        ret = AppSettings.WriteIniValue("Scale_NO:" & ScaleNo, "Scale_Memori_W", CStr(AppSettings.ScaleMemoriW), SpecFilePath)
+        ret = AppSettings.WriteIniValue("Scale_NO:" & ScaleNo, "Scale_Memori_E", CStr(AppSettings.ScaleMemoriE), SpecFilePath)
+        ret = AppSettings.WriteIniValue("Scale_NO:" & ScaleNo, "Form_Back_Color", AppSettings.FormBackColorName, SpecFilePath)
+        ret = AppSettings.WriteIniValue("Scale_NO:" & ScaleNo, "Form_Opacity_100", CStr(AppSettings.FormOpacity), SpecFilePath)
         ret = AppSettings.WriteIniValue("Scale_NO:" & ScaleNo, "LengthCombo_InitItem", Me.CmbKijunLength.Text, SpecFilePath)
         ret = AppSettings.WriteIniValue("Scale_NO:" & ScaleNo, "LengthCombo_Value", Me.CmbKijunLength.Text, SpecFilePath)
         ret = AppSettings.WriteIniValue("Scale_NO:" & ScaleNo, "Scale_Factor", Me.CmbBairitu.Text, SpecFilePath)
         ret = AppSettings.WriteIniValue("Scale_NO:" & ScaleNo, "Memori_Pitch", CStr(MemoriPitch), SpecFilePath)
         ret = AppSettings.WriteIniValue("Scale_NO:" & ScaleNo, "Point_Length", CStr(PointLength), SpecFilePath)
         ret = AppSettings.WriteIniValue("Scale_NO:" & ScaleNo, "Memori_Count", CStr(MemoriCount), SpecFilePath)
-        ret = AppSettings.WriteIniValue("Scale_NO:" & ScaleNo, "MemoriLine0_Length", CStr(AppSettings.TopMargin), SpecFilePath)
-        ret = AppSettings.WriteIniValue("Scale_NO:" & ScaleNo, "MemoriLine1_Length", CStr(AppSettings.BottomMargin), SpecFilePath)
-        ret = AppSettings.WriteIniValue("Scale_NO:" & ScaleNo, "MemoriLine5_Length", CStr(AppSettings.ScaleFactor), SpecFilePath)
-        ret = AppSettings.WriteIniValue("Scale_NO:" & ScaleNo, "MemoriLine10_Length", CStr(AppSettings.ZoomFactor), SpecFilePath)
-        ret = AppSettings.WriteIniValue("Scale_NO:" & ScaleNo, "MemoriLine0_Color", AppSettings.SectionName, SpecFilePath)
-        ret = AppSettings.WriteIniValue("Scale_NO:" & ScaleNo, "MemoriLine1_Color", AppSettings.KeyName, SpecFilePath)
-        ret = AppSettings.WriteIniValue("Scale_NO:" & ScaleNo, "MemoriLine5_Color", AppSettings.DefaultValue, SpecFilePath)
-        ret = AppSettings.WriteIniValue("Scale_NO:" & ScaleNo, "MemoriLine10_Color", AppSettings.FilePath, SpecFilePath)
+        ret = AppSettings.WriteIniValue("Scale_NO:" & ScaleNo, "MemoriLine0_Length", CStr(AppSettings.MemoriLine0Length), SpecFilePath)
+        ret = AppSettings.WriteIniValue("Scale_NO:" & ScaleNo, "MemoriLine1_Length", CStr(AppSettings.MemoriLine1Length), SpecFilePath)
+        ret = AppSettings.WriteIniValue("Scale_NO:" & ScaleNo, "MemoriLine5_Length", CStr(AppSettings.MemoriLine5Length), SpecFilePath)
+        ret = AppSettings.WriteIniValue("Scale_NO:" & ScaleNo, "MemoriLine10_Length", CStr(AppSettings.MemoriLine10Length), SpecFilePath)
+        ret = AppSettings.WriteIniValue("Scale_NO:" & ScaleNo, "MemoriLine0_Color", AppSettings.MemoriLine0Color, SpecFilePath)
+        ret = AppSettings.WriteIniValue("Scale_NO:" & ScaleNo, "MemoriLine1_Color", AppSettings.MemoriLine1Color, SpecFilePath)
+        ret = AppSettings.WriteIniValue("Scale_NO:" & ScaleNo, "MemoriLine5_Color", AppSettings.MemoriLine5Color, SpecFilePath)
+        ret = AppSettings.WriteIniValue("Scale_NO:" & ScaleNo, "MemoriLine10_Color", AppSettings.MemoriLine10Color, SpecFilePath)
 
         Return ret
     End Function
@@ -1721,7 +1720,7 @@ Public Class RulerForm
         Dim nord As Integer
 
         '追加する定規の番号
-        nord = AppSettings.CellWidth + 1
+        nord = AppSettings.ScaleNumber + 1
 
         ' The first click with no colour chosen only shows the colour list. The section is written
         ' on the next click.
@@ -1745,7 +1744,7 @@ Public Class RulerForm
 
         ret = AppSettings.WriteIniValue("Scale_NO:" & nord, "Form_Caption_String", "PCS 分一x", SpecFilePath)
         ret = AppSettings.WriteIniValue("Scale_NO:" & nord, "Form_Back_Color", Me.CmbSelectedColor.Text, SpecFilePath)
-        ret = AppSettings.WriteIniValue("Scale_NO:" & nord, "Form_Opacity_100", CStr(AppSettings.BorderWidth), SpecFilePath)
+        ret = AppSettings.WriteIniValue("Scale_NO:" & nord, "Form_Opacity_100", CStr(AppSettings.FormOpacity), SpecFilePath)
         ret = AppSettings.WriteIniValue("Scale_NO:" & nord, "LengthCombo_InitItem", Me.CmbKijunLength.Text, SpecFilePath)
         ret = AppSettings.WriteIniValue("Scale_NO:" & nord, "LengthCombo_Value", Me.CmbKijunLength.Text, SpecFilePath)
         ret = AppSettings.WriteIniValue("Scale_NO:" & nord, "Scale_Factor", Me.CmbBairitu.Text, SpecFilePath)
@@ -2130,15 +2129,15 @@ Public Class RulerForm
             rc = AppSettings.WriteIniValue("PCS分一オプション_Y", "背景色_R", CStr(AppSettings.BackgroundRed), OptionFilePath)
             rc = AppSettings.WriteIniValue("PCS分一オプション_Y", "背景色_G", CStr(AppSettings.BackgroundGreen), OptionFilePath)
             rc = AppSettings.WriteIniValue("PCS分一オプション_Y", "背景色_B", CStr(AppSettings.BackgroundBlue), OptionFilePath)
-            rc = AppSettings.WriteIniValue("PCS分一オプション_Y", "透明度", CStr(AppSettings.BackgroundAlpha), OptionFilePath)
-            rc = AppSettings.WriteIniValue("PCS分一オプション_Y", "定規_目盛配置", CStr(AppSettings.BorderStyle), OptionFilePath)
-            rc = AppSettings.WriteIniValue("PCS分一オプション_Y", "定規_目盛_N", CStr(AppSettings.ShowGrid), OptionFilePath)
-            rc = AppSettings.WriteIniValue("PCS分一オプション_Y", "定規_目盛_S", CStr(AppSettings.ShowHeader), OptionFilePath)
-            rc = AppSettings.WriteIniValue("PCS分一オプション_Y", "定規_目盛_W", CStr(AppSettings.ShowFooter), OptionFilePath)
-            rc = AppSettings.WriteIniValue("PCS分一オプション_Y", "定規_目盛_E", CStr(AppSettings.ShowBorder), OptionFilePath)
-            rc = AppSettings.WriteIniValue("PCS分一オプション_Y", "定規_長さ", CStr(AppSettings.DefaultWidth), OptionFilePath)
-            rc = AppSettings.WriteIniValue("PCS分一オプション_Y", "移動量_小", CStr(AppSettings.DefaultLineWeight), OptionFilePath)
-            rc = AppSettings.WriteIniValue("PCS分一オプション_Y", "移動量_大", CStr(AppSettings.DefaultPadding), OptionFilePath)
+            rc = AppSettings.WriteIniValue("PCS分一オプション_Y", "透明度", CStr(AppSettings.OpacityPercent), OptionFilePath)
+            rc = AppSettings.WriteIniValue("PCS分一オプション_Y", "定規_目盛配置", CStr(AppSettings.MemoriLayout), OptionFilePath)
+            rc = AppSettings.WriteIniValue("PCS分一オプション_Y", "定規_目盛_N", CStr(AppSettings.ShowMemoriN), OptionFilePath)
+            rc = AppSettings.WriteIniValue("PCS分一オプション_Y", "定規_目盛_S", CStr(AppSettings.ShowMemoriS), OptionFilePath)
+            rc = AppSettings.WriteIniValue("PCS分一オプション_Y", "定規_目盛_W", CStr(AppSettings.ShowMemoriW), OptionFilePath)
+            rc = AppSettings.WriteIniValue("PCS分一オプション_Y", "定規_目盛_E", CStr(AppSettings.ShowMemoriE), OptionFilePath)
+            rc = AppSettings.WriteIniValue("PCS分一オプション_Y", "定規_長さ", CStr(AppSettings.RulerLength), OptionFilePath)
+            rc = AppSettings.WriteIniValue("PCS分一オプション_Y", "移動量_小", CStr(AppSettings.MoveStepSmall), OptionFilePath)
+            rc = AppSettings.WriteIniValue("PCS分一オプション_Y", "移動量_大", CStr(AppSettings.MoveStepLarge), OptionFilePath)
         End If
 
         strValue = AppSettings.ReadIniValue("PCS分一オプション_Y", "背景色_R", "", OptionFilePath)
@@ -2158,42 +2157,42 @@ Public Class RulerForm
         End If
         AppSettings.BackgroundColor = Color.FromArgb(AppSettings.BackgroundRed, AppSettings.BackgroundGreen, AppSettings.BackgroundBlue)
 
-        AppSettings.BackgroundAlpha = CInt(Val(AppSettings.ReadIniValue("PCS分一オプション_Y", "透明度", CStr(AppSettings.BackgroundAlpha), OptionFilePath)))
-        AppSettings.BorderStyle = CInt(AppSettings.ReadIniValue("PCS分一オプション_Y", "定規_目盛配置", CStr(AppSettings.BorderStyle), OptionFilePath))
+        AppSettings.OpacityPercent = CInt(Val(AppSettings.ReadIniValue("PCS分一オプション_Y", "透明度", CStr(AppSettings.OpacityPercent), OptionFilePath)))
+        AppSettings.MemoriLayout = CInt(AppSettings.ReadIniValue("PCS分一オプション_Y", "定規_目盛配置", CStr(AppSettings.MemoriLayout), OptionFilePath))
 
-        strValue = AppSettings.ReadIniValue("PCS分一オプション_Y", "定規_目盛_N", CStr(AppSettings.ShowGrid), OptionFilePath)
+        strValue = AppSettings.ReadIniValue("PCS分一オプション_Y", "定規_目盛_N", CStr(AppSettings.ShowMemoriN), OptionFilePath)
         ' Only exactly "True" or "False" are accepted. Anything else defaults N and S on and W and
         ' E off. If W and E then both end up off, Load turns both back on.
         If strValue = "True" Or strValue = "False" Then
-            AppSettings.ShowGrid = CBool(strValue)
+            AppSettings.ShowMemoriN = CBool(strValue)
         Else
-            AppSettings.ShowGrid = True
+            AppSettings.ShowMemoriN = True
         End If
 
-        strValue = AppSettings.ReadIniValue("PCS分一オプション_Y", "定規_目盛_S", CStr(AppSettings.ShowHeader), OptionFilePath)
+        strValue = AppSettings.ReadIniValue("PCS分一オプション_Y", "定規_目盛_S", CStr(AppSettings.ShowMemoriS), OptionFilePath)
         If strValue = "True" Or strValue = "False" Then
-            AppSettings.ShowHeader = CBool(strValue)
+            AppSettings.ShowMemoriS = CBool(strValue)
         Else
-            AppSettings.ShowHeader = True
+            AppSettings.ShowMemoriS = True
         End If
 
-        strValue = AppSettings.ReadIniValue("PCS分一オプション_Y", "定規_目盛_W", CStr(AppSettings.ShowFooter), OptionFilePath)
+        strValue = AppSettings.ReadIniValue("PCS分一オプション_Y", "定規_目盛_W", CStr(AppSettings.ShowMemoriW), OptionFilePath)
         If strValue = "True" Or strValue = "False" Then
-            AppSettings.ShowFooter = CBool(strValue)
+            AppSettings.ShowMemoriW = CBool(strValue)
         Else
-            AppSettings.ShowFooter = False
+            AppSettings.ShowMemoriW = False
         End If
 
-        strValue = AppSettings.ReadIniValue("PCS分一オプション_Y", "定規_目盛_E", CStr(AppSettings.ShowBorder), OptionFilePath)
+        strValue = AppSettings.ReadIniValue("PCS分一オプション_Y", "定規_目盛_E", CStr(AppSettings.ShowMemoriE), OptionFilePath)
         If strValue = "True" Or strValue = "False" Then
-            AppSettings.ShowBorder = CBool(strValue)
+            AppSettings.ShowMemoriE = CBool(strValue)
         Else
-            AppSettings.ShowBorder = False
+            AppSettings.ShowMemoriE = False
         End If
 
-        AppSettings.DefaultWidth = CInt(AppSettings.ReadIniValue("PCS分一オプション_Y", "定規_長さ", CStr(AppSettings.DefaultWidth), OptionFilePath))
-        AppSettings.DefaultLineWeight = CInt(AppSettings.ReadIniValue("PCS分一オプション_Y", "移動量_小", CStr(AppSettings.DefaultLineWeight), OptionFilePath))
-        AppSettings.DefaultPadding = CInt(AppSettings.ReadIniValue("PCS分一オプション_Y", "移動量_大", CStr(AppSettings.DefaultPadding), OptionFilePath))
+        AppSettings.RulerLength = CInt(AppSettings.ReadIniValue("PCS分一オプション_Y", "定規_長さ", CStr(AppSettings.RulerLength), OptionFilePath))
+        AppSettings.MoveStepSmall = CInt(AppSettings.ReadIniValue("PCS分一オプション_Y", "移動量_小", CStr(AppSettings.MoveStepSmall), OptionFilePath))
+        AppSettings.MoveStepLarge = CInt(AppSettings.ReadIniValue("PCS分一オプション_Y", "移動量_大", CStr(AppSettings.MoveStepLarge), OptionFilePath))
 
         Return ret
     End Function
@@ -2210,15 +2209,15 @@ Public Class RulerForm
         rc = AppSettings.WriteIniValue("PCS分一オプション_Y", "背景色_R", CStr(AppSettings.BackgroundRed), OptionFilePath)
         rc = AppSettings.WriteIniValue("PCS分一オプション_Y", "背景色_G", CStr(AppSettings.BackgroundGreen), OptionFilePath)
         rc = AppSettings.WriteIniValue("PCS分一オプション_Y", "背景色_B", CStr(AppSettings.BackgroundBlue), OptionFilePath)
-        rc = AppSettings.WriteIniValue("PCS分一オプション_Y", "透明度", CStr(AppSettings.BackgroundAlpha), OptionFilePath)
-        rc = AppSettings.WriteIniValue("PCS分一オプション_Y", "定規_目盛配置", CStr(AppSettings.BorderStyle), OptionFilePath)
-        rc = AppSettings.WriteIniValue("PCS分一オプション_Y", "定規_目盛_N", CStr(AppSettings.ShowGrid), OptionFilePath)
-        rc = AppSettings.WriteIniValue("PCS分一オプション_Y", "定規_目盛_S", CStr(AppSettings.ShowHeader), OptionFilePath)
-        rc = AppSettings.WriteIniValue("PCS分一オプション_Y", "定規_目盛_W", CStr(AppSettings.ShowFooter), OptionFilePath)
-        rc = AppSettings.WriteIniValue("PCS分一オプション_Y", "定規_目盛_E", CStr(AppSettings.ShowBorder), OptionFilePath)
-        rc = AppSettings.WriteIniValue("PCS分一オプション_Y", "定規_長さ", CStr(AppSettings.DefaultWidth), OptionFilePath)
-        rc = AppSettings.WriteIniValue("PCS分一オプション_Y", "移動量_小", CStr(AppSettings.DefaultLineWeight), OptionFilePath)
-        rc = AppSettings.WriteIniValue("PCS分一オプション_Y", "移動量_大", CStr(AppSettings.DefaultPadding), OptionFilePath)
+        rc = AppSettings.WriteIniValue("PCS分一オプション_Y", "透明度", CStr(AppSettings.OpacityPercent), OptionFilePath)
+        rc = AppSettings.WriteIniValue("PCS分一オプション_Y", "定規_目盛配置", CStr(AppSettings.MemoriLayout), OptionFilePath)
+        rc = AppSettings.WriteIniValue("PCS分一オプション_Y", "定規_目盛_N", CStr(AppSettings.ShowMemoriN), OptionFilePath)
+        rc = AppSettings.WriteIniValue("PCS分一オプション_Y", "定規_目盛_S", CStr(AppSettings.ShowMemoriS), OptionFilePath)
+        rc = AppSettings.WriteIniValue("PCS分一オプション_Y", "定規_目盛_W", CStr(AppSettings.ShowMemoriW), OptionFilePath)
+        rc = AppSettings.WriteIniValue("PCS分一オプション_Y", "定規_目盛_E", CStr(AppSettings.ShowMemoriE), OptionFilePath)
+        rc = AppSettings.WriteIniValue("PCS分一オプション_Y", "定規_長さ", CStr(AppSettings.RulerLength), OptionFilePath)
+        rc = AppSettings.WriteIniValue("PCS分一オプション_Y", "移動量_小", CStr(AppSettings.MoveStepSmall), OptionFilePath)
+        rc = AppSettings.WriteIniValue("PCS分一オプション_Y", "移動量_大", CStr(AppSettings.MoveStepLarge), OptionFilePath)
 
         Return ret
     End Function
