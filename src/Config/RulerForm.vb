@@ -2036,7 +2036,7 @@ Public Class RulerForm
 
     End Sub
 
-    Private Sub Scale1_MouseEnter(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.MouseHover
+    Private Sub Scale1_MouseHover(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.MouseHover
         If ChkSize.Checked Then
             Exit Sub
         End If
@@ -2046,7 +2046,7 @@ Public Class RulerForm
     End Sub
 
 
-    Private Sub Scale1_MouseLeave(ByVal sender As Object, ByVal e As System.EventArgs) Handles BtnMemoriAwase.MouseHover, CmbKijunLength.MouseHover, BtnFormWidth.MouseHover, BtnESC.MouseHover, BtnMinimized.MouseHover, CmbBairitu.MouseHover, BtnBairitu.MouseHover, Btn_Right.MouseHover, Btn_Down.MouseHover, Btn_Left.MouseHover, Btn_Up.MouseHover, ChkSize.MouseHover, ChkIchi.MouseHover, BtnHanHaba.MouseHover
+    Private Sub Control_MouseHover(ByVal sender As Object, ByVal e As System.EventArgs) Handles BtnMemoriAwase.MouseHover, CmbKijunLength.MouseHover, BtnFormWidth.MouseHover, BtnESC.MouseHover, BtnMinimized.MouseHover, CmbBairitu.MouseHover, BtnBairitu.MouseHover, Btn_Right.MouseHover, Btn_Down.MouseHover, Btn_Left.MouseHover, Btn_Up.MouseHover, ChkSize.MouseHover, ChkIchi.MouseHover, BtnHanHaba.MouseHover
         If ChkSize.Checked Then
             Exit Sub
         End If
@@ -2055,7 +2055,7 @@ Public Class RulerForm
 
     End Sub
 
-    Private Sub Scale1_MouseHover(ByVal sender As Object, ByVal e As System.EventArgs) Handles Label2.MouseHover, LblLengthDisplay.MouseHover, LabelMove.MouseHover, Label3.MouseHover, Label5.MouseHover
+    Private Sub Label_MouseHover(ByVal sender As Object, ByVal e As System.EventArgs) Handles Label2.MouseHover, LblLengthDisplay.MouseHover, LabelMove.MouseHover, Label3.MouseHover, Label5.MouseHover
         If ChkSize.Checked Then
             Exit Sub
         End If
