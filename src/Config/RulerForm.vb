@@ -15,8 +15,8 @@ Public Class RulerForm
     ''' True while the marker line is placed and the length display is frozen.
     ''' </summary>
     Private bln_ScaleLine As Boolean
-    Private bln_ScaleMemoria_Foreground As Boolean                      '目盛ラインを交互に非表示
-    Private bln_Label_Foreground As Boolean                             '目盛数字を交互に非表示
+    Private bln_HideAlternateMemori As Boolean                          '目盛ラインを交互に非表示
+    Private bln_HideAlternateLabels As Boolean                          '目盛数字を交互に非表示
     Private KeyMoveEnabled As Boolean                                   '矢印キーでの移動可否
     Private AppPath As String
     Private AppPathFiles As String
@@ -31,10 +31,10 @@ Public Class RulerForm
     ''' </summary>
     Private EndPrgMove As Boolean                                       '画面移動処理中
     ''' <summary>
-    ''' Y of the last reference point passed to ProbeXY. Height toggles offset it to keep the
+    ''' Y of the last reference point passed to CreateMemori. Height toggles offset it to keep the
     ''' calibration.
     ''' </summary>
-    Private LastProbeY As Integer
+    Private LastReferenceY As Integer
     Private CommandArgs() As String
     Private CommandArgCount As Integer = 0
     Private bln_ScaleCreated As Boolean = False
@@ -55,7 +55,7 @@ Public Class RulerForm
     ''' </summary>
     Private bln_FirstClick As Boolean = True
     Private SizeDrag As Boolean = False
-    Private ProbeY As Integer
+    Private ReferenceY As Integer
     ''' <summary>
     ''' "U" or "D": the edge the current resize drag works from.
     ''' </summary>
@@ -339,7 +339,7 @@ Public Class RulerForm
             ' Calibrated launch. The stored PointLength puts the reference point back at the same
             ' distance above the zero line, so the ticks are drawn at once without a calibration
             ' click.
-            ProbeXY("Y", CInt(Me.Height - (PointLength + 10)))
+            CreateMemori("Y", CInt(Me.Height - (PointLength + 10)))
             Me.LblMessage.Text = ""
             KeyMoveEnabled = True
             bln_ScaleLine = True
@@ -461,12 +461,12 @@ Public Class RulerForm
                                 Me.Label0.Left = 111
                         End Select
 
-                        ' Set before ProbeXY, whose right-hand ticks are positioned from
+                        ' Set before CreateMemori, whose right-hand ticks are positioned from
                         ' LineShape0.X2.
                         Me.LineShape0.X2 = Me.Width 'フォームの幅と同じ長さの線にする
 
-                        Scale1_05()
-                        ProbeXY("Y", CInt(Me.Height - (PointLength + 10)))
+                        ClearMemori()
+                        CreateMemori("Y", CInt(Me.Height - (PointLength + 10)))
 
                     End If
                     Me.Refresh()
@@ -542,10 +542,10 @@ Public Class RulerForm
                 MemoriPitch = PointLength * 10 / KijunLength
 
                 AppSettings.FormTop = Me.Top : AppSettings.FormLeft = Me.Left : AppSettings.FormHeight = Me.Height : AppSettings.FormWidth = Me.Width
-                ' Cleared so ProbeXY uses the pitch just measured instead of reloading and
+                ' Cleared so CreateMemori uses the pitch just measured instead of reloading and
                 ' rescaling the saved one.
                 bln_ScaleCreated = False
-                ProbeXY("Y", e.Y)
+                CreateMemori("Y", e.Y)
                 Me.LabelMove.Text = ""
                 Me.BtnBairitu.Visible = True
                 Me.Cursor = Cursors.Cross
@@ -562,27 +562,27 @@ Public Class RulerForm
     ''' the previous ticks first, saves the result to the spec file, and leaves the form in reading
     ''' mode. ProgressForm is shown for the duration and disposed at the end.
     ''' </summary>
-    Private Sub ProbeXY(ByVal XY As String, ByVal Y1 As Integer)
+    Private Sub CreateMemori(ByVal XY As String, ByVal Y1 As Integer)
 
         Dim i As Integer
         Dim lineMAIN As Integer
         Dim lineCount As Integer
 
-        LastProbeY = Y1
+        LastReferenceY = Y1
         My.Forms.ProgressForm.Show()
 
         'ShapeContainer生成
         Dim shapeContainerA As New Microsoft.VisualBasic.PowerPacks.ShapeContainer()
-        Scale1_05()
-        bln_ScaleMemoria_Foreground = False
-        bln_Label_Foreground = False
+        ClearMemori()
+        bln_HideAlternateMemori = False
+        bln_HideAlternateLabels = False
 
         'コントロールのParent属性を変更することで
         'フォーム上に配置する
         shapeContainerA.Parent = Me
         MemoriContainer = shapeContainerA
 
-        ProbeY = Y1
+        ReferenceY = Y1
         ' PointLength is recomputed from the passed Y. A caller passing Height - (PointLength +
         ' 10) therefore keeps the stored distance, because the zero line is always at Height - 10.
         PointLength = LineShape0.Y1 - Y1
@@ -610,14 +610,14 @@ Public Class RulerForm
 
         '目盛間隔が狭い時は交互に非表示
         If MemoriPitch >= 0.3 Then
-            bln_ScaleMemoria_Foreground = False
+            bln_HideAlternateMemori = False
         Else
-            bln_ScaleMemoria_Foreground = True
+            bln_HideAlternateMemori = True
         End If
         If MemoriPitch >= 0.3 Then
-            bln_Label_Foreground = False
+            bln_HideAlternateLabels = False
         Else
-            bln_Label_Foreground = True
+            bln_HideAlternateLabels = True
         End If
 
         ' Tick count fills the working-area height at one tick per MemoriPitch * 10 px (100 mm).
@@ -662,7 +662,7 @@ Public Class RulerForm
                 ListA2(i).BorderWidth = 1
 
                 '目盛を交互に非表示
-                If bln_ScaleMemoria_Foreground = True Then
+                If bln_HideAlternateMemori = True Then
                     ' Even indices are the 100, 300, 500 mm ticks. The 1000 mm ticks (odd index)
                     ' always stay visible.
                     If i Mod 2 = 0 Then
@@ -677,7 +677,7 @@ Public Class RulerForm
 
             Next
         Else
-            ' A one-slot array marks this side as not drawn. Scale1_05 tests Length > 1 before
+            ' A one-slot array marks this side as not drawn. ClearMemori tests Length > 1 before
             ' disposing.
             ReDim ListA2(0)
         End If
@@ -712,7 +712,7 @@ Public Class RulerForm
                 ListC1(i).BorderWidth = 1
 
                 '目盛を交互に非表示
-                If bln_ScaleMemoria_Foreground = True Then
+                If bln_HideAlternateMemori = True Then
                     If i Mod 2 = 0 Then
                         ListC1(i).Visible = False
                     End If
@@ -757,7 +757,7 @@ Public Class RulerForm
                 ListB2(i).ForeColor = Me.Label0.ForeColor
 
                 '数字を交互に非表示
-                If bln_Label_Foreground = True Then
+                If bln_HideAlternateLabels = True Then
                     ' Odd labels (1, 3, 5 …) are hidden in dense mode, leaving the even thousands.
                     If i Mod 2 = 1 Then
 
@@ -792,7 +792,7 @@ Public Class RulerForm
 
 
                 '数字を交互に非表示
-                If bln_Label_Foreground = True Then
+                If bln_HideAlternateLabels = True Then
                     If i Mod 2 = 1 Then
 
                         ListD1(i).Visible = False
@@ -819,7 +819,7 @@ Public Class RulerForm
 
         ' The scale is saved under the section named by AppSettings.ScaleNumber. ReadScaleSpec sets
         ' ScaleNumber only for a numbered scale.
-        SavePoint_AddOnControls(SpecFilePath, AppSettings.ScaleNumber)
+        SaveScaleSpec(SpecFilePath, AppSettings.ScaleNumber)
         bln_ScaleCreated = True
         ' Recorded so the next rebuild can convert pitch and count by the ratio of new to previous
         ' scale.
@@ -838,14 +838,14 @@ Public Class RulerForm
     End Sub
 
     ''' <summary>
-    ''' Disposes the tick lines and number labels made by the last ProbeXY, and their container, and
+    ''' Disposes the tick lines and number labels made by the last CreateMemori, and their container, and
     ''' clears bln_MemoriDrawn. Label slot 0 is skipped because it is never created.
     ''' </summary>
-    Private Sub Scale1_05()
+    Private Sub ClearMemori()
 
         Dim i As Integer                '汎用N
 
-        ' Before the first ProbeXY the arrays are Nothing, so this flag must guard every access to
+        ' Before the first CreateMemori the arrays are Nothing, so this flag must guard every access to
         ' them.
         If bln_MemoriDrawn Then
             '既存の目盛表示の場合、消してから再度描画。
@@ -903,7 +903,7 @@ Public Class RulerForm
         Me.BtnMemoriAwase.ForeColor = Color.Red
         Me.Cursor = Cursors.Cross
 
-        Scale1_05()
+        ClearMemori()
     End Sub
 
     Private Sub Scale1_MouseMove(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles Me.MouseMove
@@ -1036,7 +1036,7 @@ Public Class RulerForm
 
                 If Trim(Me.CmbKijunLength.Text) <> "" Then
 
-                    ProbeXY("Y", e.Y)
+                    CreateMemori("Y", e.Y)
                 End If
             End If
 
@@ -1478,9 +1478,9 @@ Public Class RulerForm
 
     ''' <summary>
     ''' Saves the current calibration and the combo texts under section ScaleNo. Memori_Count and
-    ''' Memori_Pitch saved here are what ProbeXY reloads before rescaling.
+    ''' Memori_Pitch saved here are what CreateMemori reloads before rescaling.
     ''' </summary>
-    Private Function SavePoint_AddOnControls(ByVal CPath As String, ByVal ScaleNo As Integer) As Integer
+    Private Function SaveScaleSpec(ByVal CPath As String, ByVal ScaleNo As Integer) As Integer
         Dim ret As Integer = -1
 
         ret = AppSettings.WriteIniValue("Scale_NO:" & ScaleNo, "NO", CStr(ScaleNo), SpecFilePath)
@@ -1583,9 +1583,9 @@ Public Class RulerForm
         ' zero line, and PointLength is unchanged. For example, with a 1040 px working area the
         ' shift is 280 px.
         If Me.BtnFormWidth.Text = "短尺にする" Then
-            ProbeXY("Y", LastProbeY + Screen.PrimaryScreen.WorkingArea.Height - 760)
+            CreateMemori("Y", LastReferenceY + Screen.PrimaryScreen.WorkingArea.Height - 760)
         Else
-            ProbeXY("Y", LastProbeY - Screen.PrimaryScreen.WorkingArea.Height + 760)
+            CreateMemori("Y", LastReferenceY - Screen.PrimaryScreen.WorkingArea.Height + 760)
         End If
 
         Me.CmbBairitu.Text = BairituText
@@ -1675,7 +1675,7 @@ Public Class RulerForm
 
             bln_ScaleCreated = True
 
-            ProbeXY("Y", CInt(Me.Height - (PointLength + 10)))
+            CreateMemori("Y", CInt(Me.Height - (PointLength + 10)))
         End If
     End Sub
 
@@ -1859,7 +1859,7 @@ Public Class RulerForm
                 Me.Height = Me.Height + MoveStep
                 If Trim(Me.CmbBairitu.Text) <> "" And Trim(Me.CmbKijunLength.Text) <> "" Then
 
-                    ProbeXY("Y", (LastProbeY - Screen.PrimaryScreen.WorkingArea.Height + 760))
+                    CreateMemori("Y", (LastReferenceY - Screen.PrimaryScreen.WorkingArea.Height + 760))
                 End If
                 Me.Refresh()
                 Me.BringToFront()
@@ -1888,7 +1888,7 @@ Public Class RulerForm
 
             If Trim(Me.CmbBairitu.Text) <> "" And Trim(Me.CmbKijunLength.Text) <> "" Then
 
-                ProbeXY("Y", (LastProbeY - Screen.PrimaryScreen.WorkingArea.Height + 760))
+                CreateMemori("Y", (LastReferenceY - Screen.PrimaryScreen.WorkingArea.Height + 760))
             End If
 
             Me.Refresh()
@@ -2080,7 +2080,7 @@ Public Class RulerForm
         Me.LabelMove.Height = Me.LineShape0.Y1 - 1
 
         If Trim(Me.CmbBairitu.Text) <> "" And Trim(Me.CmbKijunLength.Text) <> "" Then
-            ProbeXY("Y", (LastProbeY - Screen.PrimaryScreen.WorkingArea.Height + 760))
+            CreateMemori("Y", (LastReferenceY - Screen.PrimaryScreen.WorkingArea.Height + 760))
         End If
 
         Me.CmbBairitu.Text = BairituText
@@ -2102,7 +2102,7 @@ Public Class RulerForm
         Me.LabelMove.Height = Me.LineShape0.Y1 - 1
 
         If Trim(Me.CmbBairitu.Text) <> "" And Trim(Me.CmbKijunLength.Text) <> "" Then
-            ProbeXY("Y", (LastProbeY - Screen.PrimaryScreen.WorkingArea.Height + 760))
+            CreateMemori("Y", (LastReferenceY - Screen.PrimaryScreen.WorkingArea.Height + 760))
         End If
 
         Me.CmbBairitu.Text = BairituText
