@@ -739,7 +739,7 @@ Public Class RulerForm
             For i = 1 To ListB2.Length - 1
                 ListB2(i) = New Label
 
-                ListB2(i).Parent = CType(shapeContainerA, Control)
+                ListB2(i).Parent = shapeContainerA
 
                 ListB2(i).Name = "MemoriLabel" & Format(i, "0000")
                 ListB2(i).Font = Me.Label0.Font
@@ -777,7 +777,7 @@ Public Class RulerForm
             For i = 1 To ListD1.Length - 1
                 ListD1(i) = New Label
 
-                ListD1(i).Parent = CType(shapeContainerA, Control)
+                ListD1(i).Parent = shapeContainerA
 
                 ListD1(i).Name = "MemoriLabel2" & Format(i, "0000")
                 ListD1(i).Font = Me.Label0.Font
